@@ -30,7 +30,7 @@ Public Class FormMain
 
                 If (sLine.Length > 0) AndAlso ((sLine.Substring(0, 1) = "#") = False) Then
                     ' Lines with fewer than 4 comma fields are skipped.
-                    aLine = sLine.Split(",", 100)
+                    aLine = sLine.Split({","c}, 100)
                     If (aLine.Length >= 4) Then
                         ' The first letter is upper-cased. Padding to 15 characters lines up the
                         ' bracket column in the Courier New combo. A name of 15 or more characters
@@ -128,7 +128,7 @@ Public Class FormMain
 
             ' The model is whatever follows the first "]". For example, "infernus       [infernus]
             ' infernus2" gives "infernus2".
-            Dim aLine() As String = sModelName.Split("]", 100)
+            Dim aLine() As String = sModelName.Split({"]"c}, 100)
             Try
                 sModelName = aLine(1).Trim
             Catch ex As Exception
