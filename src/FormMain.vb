@@ -572,19 +572,19 @@ Public Class FormMain
         p.Start()
     End Sub
 
-    Private Sub LinkLabel1_MouseClick(sender As Object, e As MouseEventArgs)
+    Private Sub LinkLabel1_MouseClick(sender As Object, e As MouseEventArgs) Handles LinkLabel1.MouseClick
         Me.openPage("www.facebook.com/ExampleModderPage")
     End Sub
 
-    Private Sub LinkLabel2_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel2_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
         Me.openPage("www.youtube.com/user/ExampleModder")
     End Sub
 
-    Private Sub LinkLabel3_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel3_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel3.LinkClicked
         Me.openPage("www.modsblog.example")
     End Sub
 
-    Private Sub Panel2_MouseClick(sender As Object, e As MouseEventArgs)
+    Private Sub Panel2_MouseClick(sender As Object, e As MouseEventArgs) Handles Panel2.MouseClick
         Me.openPage("www.facebook.com/ExampleModderPage")
     End Sub
 End Class
