@@ -507,7 +507,7 @@ Public Class FormMain
         Me.OpenFileDialog1.ShowDialog()
 
         ' Only a non-empty selection replaces the list.
-        If (Me.OpenFileDialog1.FileNames.Length > 0) Then
+        If (Me.OpenFileDialog1.FileName <> "") Then
             Me.listModdedModels.Items.Clear()
             Me.listModdedModels.Items.AddRange(Me.OpenFileDialog1.FileNames)
         End If
