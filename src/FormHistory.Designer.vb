@@ -35,7 +35,7 @@ Partial Class FormHistory
         Me.ClientSize = New System.Drawing.Size(633, 300)
         Me.Controls.Add(Me.listHistory)
         Me.Name = "FormHistory"
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "History"
         Me.ResumeLayout(False)
 
