@@ -8,7 +8,8 @@ Public Class FormMainTests
     Implements IDisposable
 
     Private ReadOnly home As String = AppDomain.CurrentDomain.BaseDirectory
-    Private ReadOnly stubLog As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "stub.log")
+    ' A log of its own for each test, so that a stand-in started late by an earlier test writes elsewhere.
+    Private ReadOnly stubLog As String = Path.GetTempFileName()
     Private ReadOnly messages As New List(Of String)
     Private answerTimer As Timer
     ' The files the open-file dialog chooses; Nothing cancels it.
@@ -18,7 +19,6 @@ Public Class FormMainTests
     Public Sub New()
         Environment.CurrentDirectory = home
         Environment.SetEnvironmentVariable("STUB_LOG", stubLog)
-        File.Delete(stubLog)
         If Directory.Exists("tmp result") Then Directory.Delete("tmp result", True)
         My.Settings.LastName = ""
         My.Settings.LastAuthor = ""
@@ -85,7 +85,7 @@ Public Class FormMainTests
 
     Private Function WaitForLog(count As Integer) As String()
         For i As Integer = 1 To 100
-            If File.Exists(stubLog) AndAlso File.ReadAllLines(stubLog).Length >= count Then Exit For
+            If File.ReadAllLines(stubLog).Length >= count Then Exit For
             Threading.Thread.Sleep(50)
         Next
         Return File.ReadAllLines(stubLog)
