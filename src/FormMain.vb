@@ -279,8 +279,8 @@ Public Class FormMain
                     sw.WriteLine("<?xml version=""1.0"" encoding=""UTF-8""?>")
                     sw.WriteLine("<package version=""1.0"">")
                     sw.WriteLine("<metadata>")
-                    sw.WriteLine("<name>" & Me.edtName.Text & "</name>")
-                    sw.WriteLine("<author>" & Me.cbAuthor.Text.Trim & "</author>")
+                    sw.WriteLine("<name>" & Security.SecurityElement.Escape(Me.edtName.Text) & "</name>")
+                    sw.WriteLine("<author>" & Security.SecurityElement.Escape(Me.cbAuthor.Text.Trim) & "</author>")
                     ' Main targets both IV and EFLC. An episode targets EFLC only.
                     If (Me.rbMain.Checked) Then
                         sw.WriteLine("<target> <game>IV</game> <game>EFLC</game> </target>")
@@ -320,12 +320,12 @@ Public Class FormMain
                         'Install new handling
                         install_addHandlingLine = True
 
-                        aTextLines.Add("<replace line=""" & sCurrentCarName & """ condition=""StartWith"">" & Me.edtHandling.Text.Trim & "</replace>")
+                        aTextLines.Add("<replace line=""" & sCurrentCarName & """ condition=""StartWith"">" & Security.SecurityElement.Escape(Me.edtHandling.Text.Trim) & "</replace>")
                     End If
                     If (Me.edtHandlingAux.Text.Trim.Length > 0) Then
                         install_addHandlingLine2 = True
 
-                        aTextLines.Add("<insert where=""Before"" line=""^"" condition=""StartWith"">" & Me.edtHandlingAux.Text.Trim & "</insert>")
+                        aTextLines.Add("<insert where=""Before"" line=""^"" condition=""StartWith"">" & Security.SecurityElement.Escape(Me.edtHandlingAux.Text.Trim) & "</insert>")
                     End If
                     If (aTextLines.Count > 0) Then
                         'If We have something to install to handling.dat...
@@ -343,7 +343,7 @@ Public Class FormMain
 
                         Me.writeXMLLine(sw, lEFLCLines, "<text:open path=""" & sBasePath & "\common\data\vehicles.ide"" createIfNotExist=""True"">")
 
-                        Me.writeXMLLine(sw, lEFLCLines, "<replace line=""" & sModelName & """ condition=""StartWith"">" & Me.edtVehicles.Text.Trim & "</replace>")
+                        Me.writeXMLLine(sw, lEFLCLines, "<replace line=""" & sModelName & """ condition=""StartWith"">" & Security.SecurityElement.Escape(Me.edtVehicles.Text.Trim) & "</replace>")
 
 
                         Me.writeXMLLine(sw, lEFLCLines, "</text:open>")
@@ -353,7 +353,7 @@ Public Class FormMain
 
                         Me.writeXMLLine(sw, lEFLCLines, "<text:open path=""" & sBasePath & "\common\data\carcols.dat"" createIfNotExist=""True"">")
 
-                        Me.writeXMLLine(sw, lEFLCLines, "<replace line=""" & sModelName & """ condition=""StartWith"">" & Me.edtCarcols.Text.Trim & "</replace>")
+                        Me.writeXMLLine(sw, lEFLCLines, "<replace line=""" & sModelName & """ condition=""StartWith"">" & Security.SecurityElement.Escape(Me.edtCarcols.Text.Trim) & "</replace>")
 
                         Me.writeXMLLine(sw, lEFLCLines, "</text:open>")
                     End If
@@ -385,10 +385,10 @@ Public Class FormMain
                     ' original line was found. Otherwise the installed line stays on restore.
                     If (install_addHandlingLine) AndAlso (handlingLine1ToFind.Trim.Length > 0) Then
                         'Restore original handling
-                        aTextLines.Add("<replace line=""" & sCurrentCarName & """ condition=""StartWith"">" & handlingLine1ToFind & "</replace>")
+                        aTextLines.Add("<replace line=""" & sCurrentCarName & """ condition=""StartWith"">" & Security.SecurityElement.Escape(handlingLine1ToFind) & "</replace>")
                     End If
                     If (install_addHandlingLine2) AndAlso (handlingLine2ToFind.Trim.Length > 0) Then
-                        aTextLines.Add("<insert where=""Before"" line=""^"" condition=""StartWith"">" & handlingLine2ToFind & "</insert>")
+                        aTextLines.Add("<insert where=""Before"" line=""^"" condition=""StartWith"">" & Security.SecurityElement.Escape(handlingLine2ToFind) & "</insert>")
                     End If
 
                     If (aTextLines.Count > 0) Then
@@ -402,14 +402,14 @@ Public Class FormMain
                     If (install_addVehicles) AndAlso (vehiclesLine <> "") Then
                         Me.writeXMLLine(sw, lEFLCLines, "<text:open path=""" & sBasePath & "\common\data\vehicles.ide"" createIfNotExist=""True"">")
 
-                        Me.writeXMLLine(sw, lEFLCLines, "<replace line=""" & sModelName & """ condition=""StartWith"">" & vehiclesLine & "</replace>")
+                        Me.writeXMLLine(sw, lEFLCLines, "<replace line=""" & sModelName & """ condition=""StartWith"">" & Security.SecurityElement.Escape(vehiclesLine) & "</replace>")
 
                         Me.writeXMLLine(sw, lEFLCLines, "</text:open>")
                     End If
                     If (install_addCarcols) AndAlso (carcolsLine <> "") Then
                         Me.writeXMLLine(sw, lEFLCLines, "<text:open path=""" & sBasePath & "\common\data\carcols.dat"" createIfNotExist=""True"">")
 
-                        Me.writeXMLLine(sw, lEFLCLines, "<replace line=""" & sModelName & """ condition=""StartWith"">" & carcolsLine & "</replace>")
+                        Me.writeXMLLine(sw, lEFLCLines, "<replace line=""" & sModelName & """ condition=""StartWith"">" & Security.SecurityElement.Escape(carcolsLine) & "</replace>")
 
                         Me.writeXMLLine(sw, lEFLCLines, "</text:open>")
                     End If

@@ -219,6 +219,17 @@ Public Class FormMainTests
         form.btGenerate.PerformClick()
         Assert.Equal({"Ann"}, My.Settings.AuthorList.Cast(Of String))
         Assert.Equal({"Fast admiral   -   Author: Ann   -   Replacing: admiral   [Main]"}, My.Settings.ModsHistory.Cast(Of String))
+
+        ' A name or data line with "&" or "<" is escaped, so the manifest stays well-formed.
+        form.edtName.Text = "Fast & <loud>"
+        form.edtHandling.Text = "ADMIRAL 1900.0 & 2.0"
+        form.btGenerate.PerformClick()
+        Dim manifest As New Xml.XmlDocument()
+        Using reader As New Xml.XmlTextReader("tmp result/assembly.xml") With {.Namespaces = False}
+            manifest.Load(reader)
+        End Using
+        Assert.Equal("Fast & <loud>", manifest.SelectSingleNode("/package/metadata/name").InnerText)
+        Assert.Equal("ADMIRAL 1900.0 & 2.0", manifest.SelectSingleNode("//replace").InnerText)
     End Sub
 
     <Fact>
