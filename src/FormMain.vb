@@ -16,8 +16,9 @@ Public Class FormMain
     Dim bShowVehLoadError As Boolean = True
 
     Private Sub loadCarList(ByVal sBaseFolder As String)
+        Dim sr As StreamReader = Nothing
         Try
-            Dim sr As New StreamReader(sBaseFolder & "vehicles.ide")
+            sr = New StreamReader(sBaseFolder & "vehicles.ide")
             Dim sLine As String = ""
             Dim aLine() As String
             Dim sSpaces As String
@@ -49,6 +50,10 @@ Public Class FormMain
             If (bShowVehLoadError) Then
                 bShowVehLoadError = False
                 MsgBox("Error loading vehicle backup files: " & ex.Message & vbNewLine & vbNewLine & "You will not be able to create the backup section.", vbExclamation)
+            End If
+        Finally
+            If (sr IsNot Nothing) Then
+                sr.Close()
             End If
         End Try
     End Sub
@@ -263,6 +268,9 @@ Public Class FormMain
                                 Exit Do
                             End If
                         Loop
+
+                        sr.Close()
+                        sr.Dispose()
                     End If
 
                     'Backup Original Files
