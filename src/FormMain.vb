@@ -161,6 +161,13 @@ Public Class FormMain
                 MsgBox("Your second handling line seems to be wrong, the vehicle name is missing.", vbCritical)
                 Me.edtHandlingAux.Focus()
             Else
+                ' Files left in "tmp result" by an earlier run for this model are removed, so only
+                ' this run's model files and originals are packaged and listed.
+                File.Delete(".\tmp result\content\" & sModelName & ".wft")
+                File.Delete(".\tmp result\content\" & sModelName & ".wtd")
+                File.Delete(".\tmp result\content\backup\" & sModelName & ".wft")
+                File.Delete(".\tmp result\content\backup\" & sModelName & ".wtd")
+
                 'Copy model files
                 For Each sFile As String In listModdedModels.Items()
                     If Path.GetExtension(sFile) = ".wtd" Then
@@ -308,8 +315,7 @@ Public Class FormMain
                     ' section closes, so for Main both sections hold the same steps.
                     lEFLCLines.Add("<content gameID=""EFLC"" name=""Install - Replaces: " & sModelName & """ description="""">")
                     Me.writeXMLLine(sw, lEFLCLines, "<archive:open path=""" & sBasePath & "\pc\models\cdimages\vehicles.img"" createIfNotExist=""False"" type=""IMG3"">")
-                    ' This checks the folder on disk. Nothing clears "tmp result", so files left
-                    ' there from an earlier run with the same model name are listed too.
+                    ' This checks the folder on disk, where only this run's model files are left.
                     If (File.Exists(".\tmp result\content\" & sModelName & ".wft")) Then
                         Me.writeXMLLine(sw, lEFLCLines, "<add source=""content\" & sModelName & ".wft"">" & sModelName & ".wft</add>")
                     End If
