@@ -448,8 +448,8 @@ Public Class FormMain
                     Try
                         ' The old package is removed first so that it is not zipped into the new
                         ' one.
-                        If (File.Exists(".\tmp result\result.oiv")) Then
-                            File.Delete(".\tmp result\result.oiv")
+                        If (File.Exists(".\tmp result\Result.oiv")) Then
+                            File.Delete(".\tmp result\Result.oiv")
                         End If
                         ' CreateFromDirectory throws if the target already exists. The zip is
                         ' built outside the folder being zipped, then copied in as Result.oiv.

@@ -230,6 +230,10 @@ Public Class FormMainTests
         End Using
         Assert.Equal("Fast & <loud>", manifest.SelectSingleNode("/package/metadata/name").InnerText)
         Assert.Equal("ADMIRAL 1900.0 & 2.0", manifest.SelectSingleNode("//replace").InnerText)
+        ' The earlier package is not zipped into the new one.
+        Using zip As Compression.ZipArchive = Compression.ZipFile.OpenRead("tmp result/Result.oiv")
+            Assert.DoesNotContain("Result.oiv", zip.Entries.Select(Function(z) z.FullName))
+        End Using
     End Sub
 
     <Fact>
