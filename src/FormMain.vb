@@ -191,11 +191,11 @@ Public Class FormMain
                     Dim carcolsLine As String = ""
 
                     ' Falls back to the main folder when neither episode is checked.
-                    Dim sBaseFolder As String = Me.mainDir
+                    Dim sBaseFolder As String = mainDir
                     If (rbTBoGT.Checked) Then
-                        sBaseFolder = Me.tbogtDir
+                        sBaseFolder = tbogtDir
                     ElseIf (rbTLaD.Checked) Then
-                        sBaseFolder = Me.tladDir
+                        sBaseFolder = tladDir
                     End If
 
                     ' This is False once the vehicle list failed to load. In that case no original
@@ -534,15 +534,15 @@ Public Class FormMain
     End Sub
 
     Private Sub RadioButton3_CheckedChanged(sender As Object, e As EventArgs) Handles rbTLaD.CheckedChanged
-        Me.loadCarList(Me.tladDir)
+        Me.loadCarList(tladDir)
     End Sub
 
     Private Sub RadioButton1_CheckedChanged(sender As Object, e As EventArgs) Handles rbMain.CheckedChanged
-        Me.loadCarList(Me.mainDir)
+        Me.loadCarList(mainDir)
     End Sub
 
     Private Sub RadioButton2_CheckedChanged(sender As Object, e As EventArgs) Handles rbTBoGT.CheckedChanged
-        Me.loadCarList(Me.tbogtDir)
+        Me.loadCarList(tbogtDir)
     End Sub
 
     Private Sub btHistoric_Click(sender As Object, e As EventArgs) Handles btHistoric.Click
@@ -563,7 +563,7 @@ Public Class FormMain
         Me.cbAuthor.Text = My.Settings.LastAuthor
 
         ' This matches rbMain being checked by default in the designer.
-        Me.loadCarList(Me.mainDir)
+        Me.loadCarList(mainDir)
     End Sub
 
     Private Sub cbAuthor_Leave(sender As Object, e As EventArgs) Handles cbAuthor.Leave
