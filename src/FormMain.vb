@@ -281,11 +281,11 @@ Public Class FormMain
                     End If
 
                     'Backup Original Files
-                    If (File.Exists(sBaseFolder & "" & sModelName & ".wft")) Then
-                        File.Copy(sBaseFolder & "" & sModelName & ".wft", ".\tmp result\content\backup\" & sModelName & ".wft", True)
+                    If (File.Exists(sBaseFolder & sModelName & ".wft")) Then
+                        File.Copy(sBaseFolder & sModelName & ".wft", ".\tmp result\content\backup\" & sModelName & ".wft", True)
                     End If
-                    If (File.Exists(sBaseFolder & "" & sModelName & ".wtd")) Then
-                        File.Copy(sBaseFolder & "" & sModelName & ".wtd", ".\tmp result\content\backup\" & sModelName & ".wtd", True)
+                    If (File.Exists(sBaseFolder & sModelName & ".wtd")) Then
+                        File.Copy(sBaseFolder & sModelName & ".wtd", ".\tmp result\content\backup\" & sModelName & ".wtd", True)
                     End If
 
                     'Create and write assembly.xml
