@@ -473,16 +473,16 @@ Public Class FormMain
                         MsgBox("Files generated at tmp result folder. Unable to create the final file, you need to do it manually using WinZip or similar", vbInformation)
                     End Try
 
-                    Dim carName As String = "Main"
+                    Dim episodeName As String = "Main"
                     If (rbTBoGT.Checked) Then
-                        carName = "TBoGT"
+                        episodeName = "TBoGT"
                     ElseIf (rbTLaD.Checked) Then
-                        carName = "TLaD"
+                        episodeName = "TLaD"
                     End If
 
                     ' Exact text is the history key. The same name, author, car and episode is
                     ' stored only once.
-                    Dim modName As String = Me.edtName.Text & "   -   Author: " & Me.cbAuthor.Text.Trim & "   -   Replacing: " & sCurrentCarName & "   [" & carName & "]"
+                    Dim modName As String = Me.edtName.Text & "   -   Author: " & Me.cbAuthor.Text.Trim & "   -   Replacing: " & sCurrentCarName & "   [" & episodeName & "]"
                     If (My.Settings.ModsHistory.Contains(modName) = False) Then
                         My.Settings.ModsHistory.Add(modName)
                         My.Settings.Save()
