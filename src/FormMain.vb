@@ -533,15 +533,15 @@ Public Class FormMain
         My.Settings.Save()
     End Sub
 
-    Private Sub RadioButton3_CheckedChanged(sender As Object, e As EventArgs) Handles rbTLaD.CheckedChanged
+    Private Sub rbTLaD_CheckedChanged(sender As Object, e As EventArgs) Handles rbTLaD.CheckedChanged
         Me.loadCarList(tladDir)
     End Sub
 
-    Private Sub RadioButton1_CheckedChanged(sender As Object, e As EventArgs) Handles rbMain.CheckedChanged
+    Private Sub rbMain_CheckedChanged(sender As Object, e As EventArgs) Handles rbMain.CheckedChanged
         Me.loadCarList(mainDir)
     End Sub
 
-    Private Sub RadioButton2_CheckedChanged(sender As Object, e As EventArgs) Handles rbTBoGT.CheckedChanged
+    Private Sub rbTBoGT_CheckedChanged(sender As Object, e As EventArgs) Handles rbTBoGT.CheckedChanged
         Me.loadCarList(tbogtDir)
     End Sub
 
