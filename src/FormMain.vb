@@ -344,8 +344,8 @@ Public Class FormMain
                     If (aTextLines.Count > 0) Then
                         'If We have something to install to handling.dat...
                         Me.writeXMLLine(sw, lEFLCLines, "<text:open path=""" & sBasePath & "\common\data\handling.dat"" createIfNotExist=""True"">")
-                        For Each aLine2 As String In aTextLines
-                            Me.writeXMLLine(sw, lEFLCLines, aLine2)
+                        For Each sTextLine As String In aTextLines
+                            Me.writeXMLLine(sw, lEFLCLines, sTextLine)
                         Next
                         Me.writeXMLLine(sw, lEFLCLines, "</text:open>")
                     End If
@@ -407,8 +407,8 @@ Public Class FormMain
 
                     If (aTextLines.Count > 0) Then
                         Me.writeXMLLine(sw, lEFLCLines, "<text:open path=""" & sBasePath & "\common\data\handling.dat"" createIfNotExist=""True"">")
-                        For Each aLine2 As String In aTextLines
-                            Me.writeXMLLine(sw, lEFLCLines, aLine2)
+                        For Each sTextLine As String In aTextLines
+                            Me.writeXMLLine(sw, lEFLCLines, sTextLine)
                         Next
                         Me.writeXMLLine(sw, lEFLCLines, "</text:open>")
                     End If
@@ -437,8 +437,8 @@ Public Class FormMain
                     If (lEFLCLines.Count > 0) Then
                         sw.WriteLine("")
                     End If
-                    For Each sLine1 As String In lEFLCLines
-                        sw.WriteLine(sLine1)
+                    For Each sEFLCLine As String In lEFLCLines
+                        sw.WriteLine(sEFLCLine)
                     Next
 
                     sw.WriteLine("</package>")
